@@ -100,10 +100,11 @@ Module ScreenSaveSettings
 
 #Region "Aurora_Settings"
     ''' <summary>
-    ''' A Long argument is stored as a 64-bit QWORD value, while the Integer setters store DWORDs.
+    ''' The Long argument is narrowed to Integer and stored as a DWORD like the other numbers, so a
+    ''' value above 2,147,483,647 throws OverflowException.
     ''' </summary>
     Public Sub AuroraAmplitude(ByVal newamp As Long)
-        My.Computer.Registry.SetValue(AuroraKey, "Amplitude", newamp)
+        My.Computer.Registry.SetValue(AuroraKey, "Amplitude", CInt(newamp))
     End Sub
     Public Function GetAuroraAmplitude() As Integer
         ' The stored value is narrowed to Integer, so anything above 2,147,483,647 throws

@@ -63,6 +63,7 @@ Public Class MainFormTests
             form.SaveButton.PerformClick()
         End Using
         Assert.Equal(21, GetAuroraAmplitude())
+        Assert.IsType(Of Integer)(Registry.GetValue(AuroraKey, "Amplitude", Nothing))
         Assert.True(IsAuroraMultiMon())
         Assert.Equal(22, GetAuroraSpeed())
         Assert.False(IsAuroraDoubleLayeredEnabled())

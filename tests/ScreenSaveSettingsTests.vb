@@ -49,7 +49,8 @@ Public Class ScreenSaveSettingsTests
 
     <Fact>
     Public Sub AmplitudeAboveIntegerMaxValueOverflows()
-        AuroraAmplitude(CLng(Integer.MaxValue) + 1)
+        Assert.Throws(Of OverflowException)(Sub() AuroraAmplitude(CLng(Integer.MaxValue) + 1))
+        Registry.SetValue(AuroraKey, "Amplitude", CLng(Integer.MaxValue) + 1, RegistryValueKind.QWord)
         Assert.Throws(Of OverflowException)(Function() GetAuroraAmplitude())
     End Sub
 End Class
