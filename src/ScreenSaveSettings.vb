@@ -173,7 +173,7 @@ Module ScreenSaveSettings
         My.Computer.Registry.SetValue(AuroraKey, "Brightness", newbrightness)
     End Sub
     Public Function AuroraGetBrightness() As Integer
-      Return My.Computer.Registry.GetValue(AuroraKey, "Brightness", 1020000000)
+        Return My.Computer.Registry.GetValue(AuroraKey, "Brightness", AuroraBrightnesslist.Cool)
     End Function
 
 #End Region
