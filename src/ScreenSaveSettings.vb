@@ -70,7 +70,7 @@ Module ScreenSaveSettings
     Public Function GetBubbleColorSpeed() As Integer
         Return My.Computer.Registry.GetValue(BubbleKey, "TurbulenceNumOctaves", 50)
     End Function
-        Public Sub BubbleMaxBubbles(ByVal Max As Integer)
+    Public Sub BubbleMaxBubbles(ByVal Max As Integer)
         My.Computer.Registry.SetValue(BubbleKey, "SphereDensity", Max)
     End Sub
     Public Function GetMaxBubbles() As Integer
